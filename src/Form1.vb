@@ -843,7 +843,7 @@ Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim i As Short
-        Dim listRateSum1 As Short
+        Dim listRateSum1 As Integer
         Dim newName As String
         Dim newProperty As String
         Dim newRate As Integer
@@ -876,8 +876,6 @@ Public Class Form1
         listRate(i) = newRate
 
         For j As Short = 0 To ListBox1.Items.Count - 1
-            ' The running total is a Short, so weights adding up to more than 32767 raise an
-            ' OverflowException here.
             listRateSum1 += listRate(j)
         Next
         listRateSum = listRateSum1
@@ -1002,7 +1000,7 @@ Public Class Form1
         ReDim Preserve listProperty(lastnum - 1)
         ReDim Preserve listRate(lastnum - 1)
         ReDim Preserve listPercent(lastnum - 1)
-        Dim listRateSum1 As Short
+        Dim listRateSum1 As Integer
         For i As Short = 0 To ListBox1.Items.Count - 1
             listRateSum1 += listRate(i)
         Next
@@ -1078,7 +1076,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim i As Short
-        Dim listRateSum1 As Short
+        Dim listRateSum1 As Integer
         Dim newName As String
         Dim newProperty As String
         Dim newRate As Integer
@@ -1364,7 +1362,7 @@ Public Class Form1
         Dim num As Integer
         Dim num1 As Short
         Dim listRateSum1 As Short
-        Dim pick As Short
+        Dim pick As Integer
         Dim rateTotal As Integer = 0
         listRateSum1 = ListBox1.Items.Count
         num = 0
@@ -1372,14 +1370,14 @@ Public Class Form1
         For i As Short = 0 To listRateSum1 - 1
             rateTotal += listRate(i)
         Next
-        ' Rnd returns a value from 0 up to but not including 1. Assigning it to a Short rounds it,
-        ' so pick runs from 0 to rateTotal. The loop then chooses the first entry whose running
-        ' total reaches pick. With weights 2 and 3, Rnd 0.7 gives 3.5, which rounds to 4. The
-        ' running totals are 2 and 5, so entry 1 is chosen.
-        pick = Rnd() * rateTotal
+        ' As in the exported Perl script, pick is a whole number from 0 to rateTotal - 1 and the
+        ' first entry whose running total is greater than pick is chosen. With weights 2 and 3,
+        ' picks 0 and 1 choose entry 0 and picks 2 to 4 choose entry 1.
+        Randomize()
+        pick = Int(Rnd() * rateTotal)
         For i As Integer = 0 To listRateSum1 - 1
             num += listRate(i)
-            If num >= pick Then
+            If num > pick Then
                 num1 = i
                 Exit For
             End If

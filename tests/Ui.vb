@@ -33,7 +33,7 @@ Module Ui
                      End Try
                      done.Set()
                  End Sub)
-        done.WaitOne()
+        If Not done.WaitOne(60000) Then Throw New TimeoutException("a dialog was left open")
         If err IsNot Nothing Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
@@ -47,6 +47,8 @@ Module Ui
     End Sub
 
     Private Sub timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        ' A file dialog keeps its form from one showing to the next.
+        answered.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms
             If f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f) AndAlso answers.Count > 0 Then
                 answered.Add(f)
