@@ -1112,7 +1112,7 @@ Public Class Form1
         ' Line breaks become <BR /> so each description stays on one line. The data file reader
         ' takes the description with a single ReadLine, and the Perl export places it inside one
         ' single-quoted line.
-        str = System.Text.RegularExpressions.Regex.Replace(str, vbNewLine, "<BR />")
+        str = System.Text.RegularExpressions.Regex.Replace(str, "\r?\n", "<BR />")
         Return str
     End Function
 

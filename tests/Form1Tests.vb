@@ -111,7 +111,7 @@ Public Class Form1Tests
     Public Sub SelectingShowsTheEntryAndWritesItsPreview()
         Ui.Run(Sub()
                    Dim f As Form1 = Start()
-                   Add(f, "A", "one" + vbNewLine + "two", "1")
+                   Add(f, "A", "one" + vbLf + "two", "1")
                    Add(f, "B", "b", "2")
                    f.ListBox1.SelectedIndex = 0
                    Assert.Equal({"A", "one<BR />two", "1", "33.3333%"}, {f.TextBox1.Text, f.TextBox2.Text, f.TextBox3.Text, f.Label2.Text})
