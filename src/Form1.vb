@@ -83,21 +83,21 @@ Public Class Form1
                             st = sr.ReadLine
                             longHeader = st
                             st = sr.ReadLine
-                            Do Until st = Module1.filecheck
+                            Do Until st = Module1.filecheck Or st Is Nothing
                                 longHeader = longHeader + vbNewLine + st
                                 st = sr.ReadLine
                             Loop
                             st = sr.ReadLine
                             longFooter = st
                             st = sr.ReadLine
-                            Do Until st = Module1.fileCheck2
+                            Do Until st = Module1.fileCheck2 Or st Is Nothing
                                 longFooter = longFooter + vbNewLine + st
                                 st = sr.ReadLine
                             Loop
                             Dim num As Short
                             num = -1
                             st = sr.ReadLine
-                            Do Until st = Module1.filecheck
+                            Do Until st = Module1.filecheck Or st Is Nothing
                                 num += 1
                                 ReDim Preserve newNames(num)
                                 ReDim Preserve newProperties(num)
@@ -115,9 +115,9 @@ Public Class Form1
                                 st = sr.ReadLine
                             Loop
                             ' The arrays, ListBox1 and the module settings are replaced only after
-                            ' the closing marker has been read. A marker mismatch, or a weight
-                            ' line that cannot convert to Integer, leaves the current data as it
-                            ' was.
+                            ' the closing marker has been read. A marker mismatch, a file that
+                            ' ends before its markers, or a weight line that cannot convert to
+                            ' Integer, leaves the current data as it was.
                             If st = Module1.filecheck Then
                                 sr.Close()
                                 Module1.Pass = textName
@@ -156,6 +156,7 @@ Public Class Form1
                         StatusBarPanel1.Text = "データファイルが読み出せませんでした。"
                     End If
                 Catch ex As Exception
+                    If Not (sr Is Nothing) Then sr.Close()
                     StatusBarPanel1.Text = "データファイルが読み出せませんでした。"
                     MessageBox.Show(ex.ToString())
                 End Try
@@ -208,21 +209,21 @@ Public Class Form1
                         st = sr.ReadLine
                         longHeader = st
                         st = sr.ReadLine
-                        Do Until st = Module1.filecheck
+                        Do Until st = Module1.filecheck Or st Is Nothing
                             longHeader = longHeader + vbNewLine + st
                             st = sr.ReadLine
                         Loop
                         st = sr.ReadLine
                         longFooter = st
                         st = sr.ReadLine
-                        Do Until st = Module1.fileCheck2
+                        Do Until st = Module1.fileCheck2 Or st Is Nothing
                             longFooter = longFooter + vbNewLine + st
                             st = sr.ReadLine
                         Loop
                         Dim num As Short
                         num = -1
                         st = sr.ReadLine
-                        Do Until st = Module1.filecheck
+                        Do Until st = Module1.filecheck Or st Is Nothing
                             num += 1
                             ReDim Preserve newNames(num)
                             ReDim Preserve newProperties(num)
@@ -276,6 +277,7 @@ Public Class Form1
                     StatusBarPanel1.Text = "データファイルが読み出せませんでした。"
                 End If
             Catch ex As Exception
+                If Not (sr Is Nothing) Then sr.Close()
                 StatusBarPanel1.Text = "データファイルが読み出せませんでした。"
                 MessageBox.Show(ex.ToString())
             End Try
@@ -326,6 +328,7 @@ Public Class Form1
     Private Sub OpenSetUpFile()
 
         Dim objReader As StreamReader
+        Dim checkReader As StreamReader
         Try
             '設定ファイルから
             objReader = New StreamReader(Module1.fileName, System.Text.Encoding.GetEncoding(932))
@@ -360,7 +363,7 @@ Public Class Form1
                     Module1.Pass = pass
                     Module1.Header = strHeader
                     Module1.Footer = strFooter
-                    Dim checkReader As New StreamReader(Module1.rprFileName, System.Text.Encoding.GetEncoding(932))
+                    checkReader = New StreamReader(Module1.rprFileName, System.Text.Encoding.GetEncoding(932))
                     Dim rpr As Boolean
                     st = checkReader.ReadLine()
                     If st = Module1.filecheck Then
@@ -403,6 +406,8 @@ Public Class Form1
         Catch ex As Exception
             ' If the StreamReader could not be created, objReader is Nothing and Close throws. The
             ' inner handler then still writes the default files, only without showing the message.
+            ' checkReader is closed first, or the flag file could not be rewritten.
+            If Not (checkReader Is Nothing) Then checkReader.Close()
             Try
                 objReader.Close()
                 MessageBox.Show(ex.ToString())
@@ -639,6 +644,7 @@ Public Class Form1
                             strHeader = st
                             st = objReader.ReadLine()
                             Do Until st = Module1.filecheck
+                                If st Is Nothing Then Throw New EndOfStreamException()
                                 strHeader = strHeader + vbNewLine + st
                                 st = objReader.ReadLine()
                             Loop
@@ -650,6 +656,7 @@ Public Class Form1
                             ' .rpr data file, whose footer ends with fileCheck2. OpenFileDialog1
                             ' offers both file types, and the entries in a data file are ignored.
                             Do Until st = Module1.filecheck Or st = Module1.fileCheck2
+                                If st Is Nothing Then Throw New EndOfStreamException()
                                 strFooter = strFooter + vbNewLine + st
                                 st = objReader.ReadLine()
                             Loop
@@ -668,6 +675,7 @@ Public Class Form1
                     End If
 
                 Catch ex As Exception
+                    If Not (objReader Is Nothing) Then objReader.Close()
                     StatusBarPanel1.Text = "外部設定ファイルが読み出せませんでした。"
                 End Try
             Else
@@ -1320,10 +1328,14 @@ Public Class Form1
                 subkey.SetValue("", name)
 
                 ' 値名shell\open\command、値のデータにコマンドを設定する
+                regkey = subkey
                 subkey = subkey.CreateSubKey("shell\" & verb)
+                regkey.Close()
                 subkey.SetValue("", menuText)
 
+                regkey = subkey
                 subkey = subkey.CreateSubKey("command")
+                regkey.Close()
                 subkey.SetValue("", command)
                 subkey.Close()
 
@@ -1433,8 +1445,9 @@ Public Class Form1
             sw.WriteLine("")
             sw.WriteLine("## --- 出力結果を設定")
             For i As Short = 0 To lastnum
+                ' Backslashes and apostrophes are escaped so the text stays one Perl literal.
                 sw.WriteLine("$luck" + (i + 1).ToString + " = '" + _
-                listName(i) + "<P>" + listProperty(i) + "';")
+                (listName(i) + "<P>" + listProperty(i)).Replace("\", "\\").Replace("'", "\'") + "';")
             Next
             sw.WriteLine("## 基本設定ここまで")
             sw.WriteLine("")

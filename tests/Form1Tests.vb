@@ -297,6 +297,12 @@ Public Class Form1Tests
                    f.MenuItem5.PerformClick()
                    Assert.Empty(Titles(f))
                    Assert.Equal({"＜タイトル＞", "", "データファイルを正常に読み出しました。"}, {f.TextBox1.Text, f.Label2.Text, f.StatusBarPanel1.Text})
+                   Add(f, "A", "a", "1")
+                   File.WriteAllLines(Module1.dataName, Settings("#!/bin/perl", "<h2>", "<f2>").Take(6), sjis)
+                   Ui.Answer(Ui.Press("Yes"), Ui.Press("Open"))
+                   f.MenuItem5.PerformClick()
+                   Assert.Equal({"データファイルが読み出せませんでした。", "#!/opt/perl"}, {f.StatusBarPanel1.Text, Module1.Pass})
+                   Assert.Equal({"A"}, Titles(f))
                    f.Close()
                End Sub)
     End Sub
@@ -305,8 +311,8 @@ Public Class Form1Tests
     Public Sub PerlExportRunsAndPrintsAnEntry()
         Ui.Run(Sub()
                    Dim f As Form1 = Start()
-                   Add(f, "A", "a", "1")
-                   Add(f, "B", "b", "3")
+                   Add(f, "A", "it's", "1")
+                   Add(f, "B", "C:\", "3")
                    Module1.CGIName = Temp(".cgi")
                    Ui.Answer(Ui.Press("Save"))
                    f.MenuItem24.PerformClick()
@@ -317,7 +323,7 @@ Public Class Form1Tests
                    Dim output As String = Process.Start(perl).StandardOutput.ReadToEnd()
                    Assert.StartsWith("Content-type: text/html" + vbLf + vbLf + Module1.Header, output)
                    Assert.Contains(Module1.Footer, output)
-                   Assert.Matches("<B>(A<P>a|B<P>b)</B>", output)
+                   Assert.Matches("<B>(A<P>it's|B<P>C:\\)</B>", output)
                End Sub)
     End Sub
 
@@ -431,6 +437,10 @@ Public Class Form1Tests
                        f.MenuItem18.PerformClick()
                        Assert.Equal({"#!/bin/perl", "<h2>", "<f2>"}, {Module1.Pass, Module1.Header, Module1.Footer})
                        Assert.Equal({"A"}, Titles(f))
+                       File.WriteAllLines(Module1.fileName, Settings("#!/opt/perl", "<h>", "<f>").Take(6), sjis)
+                       Ui.Answer(Ui.Press("Yes"), Ui.Press("Open"))
+                       f.MenuItem18.PerformClick()
+                       Assert.Equal({"外部設定ファイルが読み出せませんでした。", "#!/bin/perl"}, {f.StatusBarPanel1.Text, Module1.Pass})
                    Finally
                        Module1.fileName = settingsFile
                        f.Close()
@@ -457,7 +467,9 @@ Public Class Form1Tests
     <Fact>
     Public Sub DataFileOnTheCommandLineIsOpened()
         File.Delete(dir + "/RealPeach.html")
-        Dim program As Process = Process.Start("mono", """" + dir + "/RealPeach.exe"" " + DataFile("#!/opt/perl", "<h>", "<f>", "X", "x", "1", "50", "Y", "y", "1", "50"))
+        Dim cut As String = Temp(".rpr")
+        File.WriteAllLines(cut, Settings("#!/opt/perl", "<h>", "<f>").Take(6), sjis)
+        Dim program As Process = Process.Start("mono", """" + dir + "/RealPeach.exe"" " + cut + " " + DataFile("#!/opt/perl", "<h>", "<f>", "X", "x", "1", "50", "Y", "y", "1", "50"))
         Try
             Dim shown As String = ""
             For i As Integer = 1 To 100
@@ -502,6 +514,13 @@ Public Class Form1Tests
                    File.WriteAllLines(Module1.rprFileName, {Module1.filecheck, "True", "junk"}, sjis)
                    f = Start(False)
                    Assert.Equal({"#!/opt/perl", "設定ファイルを正常に読み出しました。"}, {Module1.Pass, f.StatusBarPanel1.Text})
+                   Assert.Equal({Module1.filecheck, "False", Module1.filecheck}, File.ReadAllLines(Module1.rprFileName, sjis))
+                   f.Close()
+                   File.WriteAllLines(Module1.fileName, Settings("#!/opt/perl", "<h>", "<f>"), sjis)
+                   File.WriteAllLines(Module1.rprFileName, {Module1.filecheck, "maybe", Module1.filecheck}, sjis)
+                   Ui.Answer(Ui.Press("OK"))
+                   f = Start(False)
+                   Assert.Equal({Module1.initialPass, "設定にて基本設定を行ってください。"}, {Module1.Pass, f.StatusBarPanel1.Text})
                    Assert.Equal({Module1.filecheck, "False", Module1.filecheck}, File.ReadAllLines(Module1.rprFileName, sjis))
                    f.Close()
                End Sub)
