@@ -59,7 +59,7 @@ Public Class Form1
                 Dim sr As StreamReader
                 Dim st As String
                 Dim fileName As String
-                Dim textName As String
+                Dim pass As String
                 Dim newNames() As String
                 Dim newProperties() As String
                 Dim newRates() As Integer
@@ -77,7 +77,7 @@ Public Class Form1
                     sr = New StreamReader(fileName, System.Text.Encoding.GetEncoding(932))
                     st = sr.ReadLine
                     If st = Module1.filecheck Then
-                        textName = sr.ReadLine
+                        pass = sr.ReadLine
                         st = sr.ReadLine
                         If st = Module1.filecheck Then
                             st = sr.ReadLine
@@ -120,7 +120,7 @@ Public Class Form1
                             ' Integer, leaves the current data as it was.
                             If st = Module1.filecheck Then
                                 sr.Close()
-                                Module1.Pass = textName
+                                Module1.Pass = pass
                                 Module1.Header = longHeader
                                 Module1.Footer = longFooter
                                 ListBox1.Items.Clear()
@@ -190,7 +190,7 @@ Public Class Form1
             'Shift JIS で読み込む
             Dim sr As StreamReader
             Dim st As String
-            Dim textName As String
+            Dim pass As String
             Dim newNames() As String
             Dim newProperties() As String
             Dim newRates() As Integer
@@ -203,7 +203,7 @@ Public Class Form1
                 sr = New StreamReader(fileName, System.Text.Encoding.GetEncoding(932))
                 st = sr.ReadLine
                 If st = Module1.filecheck Then
-                    textName = sr.ReadLine
+                    pass = sr.ReadLine
                     st = sr.ReadLine
                     If st = Module1.filecheck Then
                         st = sr.ReadLine
@@ -243,7 +243,7 @@ Public Class Form1
                             ' Yes also replaces the path, header and footer. No keeps the current
                             ' ones and loads only the entries.
                             If result = DialogResult.Yes Then
-                                Module1.Pass = textName
+                                Module1.Pass = pass
                                 Module1.Header = longHeader
                                 Module1.Footer = longFooter
                             End If
@@ -498,13 +498,13 @@ Public Class Form1
                 ' The preview is built from the text boxes rather than the stored arrays, so edits
                 ' not yet applied with Button3 also show. With no selection, the preview is left
                 ' as it is.
-                Dim type As String
-                type = Module1.Header + "<P><font color=" + _
+                Dim html As String
+                html = Module1.Header + "<P><font color=" + _
                 Module1.DAP + "#FF0000" + _
                 Module1.DAP + " size=4><B>" + _
                 TextBox1.Text + "<P>" + _
                 TextBox2.Text + Module1.Footer
-                writeBrowser(type)
+                writeBrowser(html)
             End If
         Else
             StatusBarPanel1.Text = "ヘッダーは変更されませんでした。"
@@ -565,13 +565,13 @@ Public Class Form1
 
             Else
                 ' Same preview shape as in MenuItem13_Click, built from the current text boxes.
-                Dim type As String
-                type = Module1.Header + "<P><font color=" + _
+                Dim html As String
+                html = Module1.Header + "<P><font color=" + _
                 Module1.DAP + "#FF0000" + _
                 Module1.DAP + " size=4><B>" + _
                 TextBox1.Text + "<P>" + _
                 TextBox2.Text + Module1.Footer
-                writeBrowser(type)
+                writeBrowser(html)
             End If
         Else
             StatusBarPanel1.Text = "フッターは変更されませんでした。"
@@ -691,11 +691,11 @@ Public Class Form1
     ''' Every preview is written to RealPeach.html beside the executable, replacing the previous
     ''' one, and the browser is pointed at that file. Form1_Closed deletes it.
     ''' </summary>
-    Private Sub writeBrowser(ByVal e As String)
+    Private Sub writeBrowser(ByVal html As String)
         Dim fileName As String
         fileName = Module1.GetAppPath.ToString + "\RealPeach.html"
         Dim objWriter As New StreamWriter(fileName, False, System.Text.Encoding.GetEncoding(932))
-        objWriter.WriteLine(e)
+        objWriter.WriteLine(html)
         objWriter.Close()
         AxWebBrowser1.Navigate(fileName)
     End Sub
@@ -911,15 +911,15 @@ Public Class Form1
             TextBox3.Text = listRate(num)
             ' The percent is rounded to four places; weight 1 out of a total of 3 shows 33.3333%.
             Label2.Text = System.Math.Round(listPercent(num), 4).ToString + "%"
-            Dim type As String
+            Dim html As String
             ' The preview markup is header, red title, description and footer. MenuItem13_Click
             ' and MenuItem14_Click build the same shape from the text boxes.
-            type = Module1.Header + "<P><font color=" + _
+            html = Module1.Header + "<P><font color=" + _
             Module1.DAP + "#FF0000" + _
             Module1.DAP + " size=4><B>" + _
             listName(num) + "<P>" + _
             listProperty(num) + Module1.Footer
-            writeBrowser(type)
+            writeBrowser(html)
             selectIndex = num
         End If
         checkAll()
@@ -1371,15 +1371,15 @@ Public Class Form1
     ''' Draws one entry at random in proportion to its weight and selects it.
     ''' </summary>
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        Dim num As Integer
-        Dim num1 As Short
-        Dim listRateSum1 As Short
+        Dim runningTotal As Integer
+        Dim chosen As Short
+        Dim itemCount As Short
         Dim pick As Integer
         Dim rateTotal As Integer = 0
-        listRateSum1 = ListBox1.Items.Count
-        num = 0
+        itemCount = ListBox1.Items.Count
+        runningTotal = 0
 
-        For i As Short = 0 To listRateSum1 - 1
+        For i As Short = 0 To itemCount - 1
             rateTotal += listRate(i)
         Next
         ' As in the exported Perl script, pick is a whole number from 0 to rateTotal - 1 and the
@@ -1387,16 +1387,16 @@ Public Class Form1
         ' picks 0 and 1 choose entry 0 and picks 2 to 4 choose entry 1.
         Randomize()
         pick = Int(Rnd() * rateTotal)
-        For i As Integer = 0 To listRateSum1 - 1
-            num += listRate(i)
-            If num > pick Then
-                num1 = i
+        For i As Integer = 0 To itemCount - 1
+            runningTotal += listRate(i)
+            If runningTotal > pick Then
+                chosen = i
                 Exit For
             End If
         Next
-        selectIndex = num1
-        ListBox1.SelectedIndex = num1
-        showProperty(num1)
+        selectIndex = chosen
+        ListBox1.SelectedIndex = chosen
+        showProperty(chosen)
         checkAll()
     End Sub
 
@@ -1417,9 +1417,9 @@ Public Class Form1
             pass = Module1.Pass
             Dim lastnum As Short
             lastnum = ListBox1.Items.Count - 1
-            Dim eternal As Integer
+            Dim rateTotal As Integer
             For i As Short = 0 To lastnum
-                eternal += listRate(i)
+                rateTotal += listRate(i)
             Next
             ' The script is written in Shift JIS with Module1.Pass verbatim as its first line, and
             ' nothing is added before it.
@@ -1473,28 +1473,28 @@ Public Class Form1
             sw.WriteLine(vbTab + "srand;")
             sw.WriteLine(vbTab + "$x = rand;")
             sw.WriteLine("")
-            sw.WriteLine(vbTab + "# $x は 0 から " + eternal.ToString + " までの整数値を返します。")
+            sw.WriteLine(vbTab + "# $x は 0 から " + rateTotal.ToString + " までの整数値を返します。")
             ' int($x * total) yields an integer from 0 to total - 1, which the thresholds below
             ' split up.
-            sw.WriteLine(vbTab + "$x = int($x * " + eternal.ToString + ");")
+            sw.WriteLine(vbTab + "$x = int($x * " + rateTotal.ToString + ");")
             sw.WriteLine("")
-            Dim foot As Integer
-            foot = 0
+            Dim runningTotal As Integer
+            runningTotal = 0
             ' The if/elsif chain compares $x with running totals. Weights 2, 3 and 5 (total 10)
             ' give $x < 2 for $luck1, $x < 5 for $luck2 and else for $luck3. That is 20, 30 and 50
             ' percent.
             sw.WriteLine(vbTab + "# 確率 " + listPercent(0).ToString + "%")
-            foot += listRate(0)
-            sw.WriteLine("  if ($x < " + foot.ToString + ") {" + vbTab + "$luck = " + Module1.DAP + "$luck1" + Module1.DAP + "; }")
+            runningTotal += listRate(0)
+            sw.WriteLine("  if ($x < " + runningTotal.ToString + ") {" + vbTab + "$luck = " + Module1.DAP + "$luck1" + Module1.DAP + "; }")
             For i As Short = 1 To lastnum - 1
                 sw.WriteLine(vbTab + "# 確率 " + listPercent(i).ToString + "%")
-                foot += listRate(i)
-                sw.WriteLine("  elsif ($x < " + foot.ToString + ") {" + vbTab + "$luck = " + Module1.DAP + "$luck" + (i + 1).ToString + Module1.DAP + "; }")
+                runningTotal += listRate(i)
+                sw.WriteLine("  elsif ($x < " + runningTotal.ToString + ") {" + vbTab + "$luck = " + Module1.DAP + "$luck" + (i + 1).ToString + Module1.DAP + "; }")
             Next
             ' The last entry always gets the else branch. With a single entry, both the if and the
             ' else pick $luck1.
             sw.WriteLine(vbTab + "# 確率 " + listPercent(lastnum).ToString + "%")
-            foot += listRate(lastnum)
+            runningTotal += listRate(lastnum)
             sw.WriteLine("  else { $luck = " + Module1.DAP + "$luck" + (lastnum + 1).ToString + Module1.DAP + "; }")
             sw.WriteLine("}")
             sw.WriteLine("")
@@ -1527,13 +1527,13 @@ Public Class Form1
         'それっぽくする
         Dim lastnum As Short
         lastnum = ListBox1.Items.Count - 1
-        Dim eternal As Integer
+        Dim rateTotal As Integer
         For i As Short = 0 To lastnum
-            eternal += listRate(i)
+            rateTotal += listRate(i)
         Next
         ' With weights 1 and 3, the heading shows a total of 4 and the entries show (1/25%) and
         ' (3/75%).
-        HTMLTEXT += "一覧　※()内は<b>" + eternal.ToString + "中の確率</b>/<i>確率％</i><br />"
+        HTMLTEXT += "一覧　※()内は<b>" + rateTotal.ToString + "中の確率</b>/<i>確率％</i><br />"
         HTMLTEXT += vbNewLine & "<br />"
         For i As Short = 0 To lastnum
             HTMLTEXT += vbNewLine + listName(i) + "(<b>" + listRate(i).ToString + "</b>" + _
