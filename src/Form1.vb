@@ -58,7 +58,6 @@ Public Class Form1
                 'Shift JIS で読み込む
                 Dim sr As StreamReader
                 Dim st As String
-                Dim fileName As String
                 Dim pass As String
                 Dim newNames() As String
                 Dim newProperties() As String
@@ -66,7 +65,6 @@ Public Class Form1
                 Dim newPercents() As Single
                 Dim longHeader As String
                 Dim longFooter As String
-                fileName = strCmdLine
                 Try
 
                     ' The data file is read as Shift JIS in this order: filecheck, path,
@@ -74,7 +72,7 @@ Public Class Form1
                     ' entry follows as title, description, weight, percent and fileCheck2, and a
                     ' final filecheck closes the file. The first header line and the first footer
                     ' line are taken without checking for a marker.
-                    sr = New StreamReader(fileName, System.Text.Encoding.GetEncoding(932))
+                    sr = New StreamReader(strCmdLine, System.Text.Encoding.GetEncoding(932))
                     st = sr.ReadLine
                     If st = Module1.filecheck Then
                         pass = sr.ReadLine
@@ -448,7 +446,7 @@ Public Class Form1
     End Sub
 
     Private Sub openSetupFile_()
-        Module1.fileName = Module1.GetAppPath.ToString + "\set.orz"
+        Module1.fileName = Module1.GetAppPath + "\set.orz"
         Dim strHeader As String
         Dim fnum As Integer
         Dim Pass As String
@@ -518,21 +516,15 @@ Public Class Form1
         MessageBoxButtons.OKCancel, _
         MessageBoxIcon.Question)
         If result = DialogResult.OK Then
-            Dim pass As String
-            Dim header As String
-            Dim footer As String
-            pass = Module1.Pass
-            header = Module1.Header
-            footer = Module1.Footer
             ' Same layout that OpenSetUpFile reads. Header and footer are written as they are, one
             ' line per line break.
             Dim sw As New StreamWriter(Module1.fileName, False, System.Text.Encoding.GetEncoding(932))
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(pass)
+            sw.WriteLine(Module1.Pass)
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(header)
+            sw.WriteLine(Module1.Header)
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(footer)
+            sw.WriteLine(Module1.Footer)
             sw.WriteLine(Module1.filecheck)
             sw.Close()
             StatusBarPanel1.Text = "設定ファイルを保存しました。"
@@ -588,19 +580,13 @@ Public Class Form1
             SaveFileDialog1.FileName = Module1.fileName
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                 Dim fileName As String = SaveFileDialog1.FileName
-                Dim pass As String
-                Dim header As String
-                Dim footer As String
-                pass = Module1.Pass
-                header = Module1.Header
-                footer = Module1.Footer
                 Dim sw As New StreamWriter(fileName, False, System.Text.Encoding.GetEncoding(932))
                 sw.WriteLine(Module1.filecheck)
-                sw.WriteLine(pass)
+                sw.WriteLine(Module1.Pass)
                 sw.WriteLine(Module1.filecheck)
-                sw.WriteLine(header)
+                sw.WriteLine(Module1.Header)
                 sw.WriteLine(Module1.filecheck)
-                sw.WriteLine(footer)
+                sw.WriteLine(Module1.Footer)
                 sw.WriteLine(Module1.filecheck)
                 sw.Close()
                 StatusBarPanel1.Text = "設定ファイルを " + fileName + " に保存しました。"
@@ -693,7 +679,7 @@ Public Class Form1
     ''' </summary>
     Private Sub writeBrowser(ByVal html As String)
         Dim fileName As String
-        fileName = Module1.GetAppPath.ToString + "\RealPeach.html"
+        fileName = Module1.GetAppPath + "\RealPeach.html"
         Dim objWriter As New StreamWriter(fileName, False, System.Text.Encoding.GetEncoding(932))
         objWriter.WriteLine(html)
         objWriter.Close()
@@ -767,16 +753,11 @@ Public Class Form1
         ' weight that fails to parse is reported in the status bar.
         If Not (TextBox1.Text = "") Then
             If Not (TextBox3.Text = "") Then
-                Dim flag As Boolean
-                Dim pick As String
-                pick = TextBox3.Text
-                flag = True
                 Try
-                    Dim result As Double = Double.Parse(pick)
+                    Double.Parse(TextBox3.Text)
                     Button3.Enabled = True
                     Button5.Enabled = True
                 Catch
-                    flag = False
                     StatusBarPanel1.Text = "数字以外は入力できません"
                     Button3.Enabled = False
                     Button5.Enabled = False
@@ -1073,7 +1054,7 @@ Public Class Form1
 
     Private Sub Form1_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Dim fileName As String
-        fileName = Module1.GetAppPath.ToString + "\RealPeach.html"
+        fileName = Module1.GetAppPath + "\RealPeach.html"
         File.Delete(fileName)
     End Sub
 
@@ -1120,8 +1101,7 @@ Public Class Form1
         ' Line breaks become <BR /> so each description stays on one line. The data file reader
         ' takes the description with a single ReadLine, and the Perl export places it inside one
         ' single-quoted line.
-        str = System.Text.RegularExpressions.Regex.Replace(str, "\r?\n", "<BR />")
-        Return str
+        Return System.Text.RegularExpressions.Regex.Replace(str, "\r?\n", "<BR />")
     End Function
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
@@ -1226,19 +1206,13 @@ Public Class Form1
         SaveFileDialog2.FileName = Module1.dataName
         If SaveFileDialog2.ShowDialog() = DialogResult.OK Then
             Dim fileName As String = SaveFileDialog2.FileName
-            Dim pass As String
-            Dim header As String
-            Dim footer As String
-            pass = Module1.Pass
-            header = Module1.Header
-            footer = Module1.Footer
             Dim sw As New StreamWriter(fileName, False, System.Text.Encoding.GetEncoding(932))
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(pass)
+            sw.WriteLine(Module1.Pass)
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(header)
+            sw.WriteLine(Module1.Header)
             sw.WriteLine(Module1.filecheck)
-            sw.WriteLine(footer)
+            sw.WriteLine(Module1.Footer)
             sw.WriteLine(Module1.fileCheck2)
             For i As Short = 0 To ListBox1.Items.Count - 1
                 sw.WriteLine(listName(i))
@@ -1409,12 +1383,6 @@ Public Class Form1
         If SaveFileDialog3.ShowDialog() = DialogResult.OK Then
 
             Dim fileName As String = SaveFileDialog3.FileName
-            Dim header As String
-            Dim footer As String
-            Dim pass As String
-            header = Module1.Header
-            footer = Module1.Footer
-            pass = Module1.Pass
             Dim lastnum As Short
             lastnum = ListBox1.Items.Count - 1
             Dim rateTotal As Integer
@@ -1424,7 +1392,7 @@ Public Class Form1
             ' The script is written in Shift JIS with Module1.Pass verbatim as its first line, and
             ' nothing is added before it.
             Dim sw As New StreamWriter(fileName, False, System.Text.Encoding.GetEncoding(932))
-            sw.WriteLine(pass)
+            sw.WriteLine(Module1.Pass)
             sw.WriteLine("")
             sw.WriteLine("## おみくじスクリプト")
             sw.WriteLine("## lucky.cgi v1.6 (1998/07/19)")
@@ -1502,9 +1470,9 @@ Public Class Form1
             sw.WriteLine("sub omikuji {")
             sw.WriteLine("print " + Module1.DAP + "Content-type: text/html\n\n" + Module1.DAP + ";")
             sw.WriteLine("print <<" + Module1.DAP + "HTML" + Module1.DAP + ";")
-            sw.WriteLine(header)
+            sw.WriteLine(Module1.Header)
             sw.WriteLine("<P><font color=" + Module1.DAP + "#FF0000" + Module1.DAP + " size=4><B>$luck</B></font>")
-            sw.WriteLine(footer)
+            sw.WriteLine(Module1.Footer)
             sw.WriteLine("HTML")
             sw.WriteLine("}")
             sw.Close()
