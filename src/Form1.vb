@@ -1019,7 +1019,6 @@ Public Class Form1
         StatusBarPanel1.Text = "削除しました。"
         checkAllFrag = False
         checkAll()
-        checkAll()
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
